@@ -63,4 +63,71 @@ Public Class Form1
         display = CheckBox1.CheckState
 
     End Sub
+    ' Sound is 16-bit mono PCM at 8000 samples per second; frequency is radians per sample.
+    Const rate As Integer = 8000, seconds As Integer = 2
+    Friend frequency As Double = 2 * Math.PI * 1000 / rate
+    Friend display As Integer
+    Private player As SecondaryBuffer
+    Private wave As Short()
+
+    Friend Sub loadplay(ByVal file As String)
+        If file = "" Then Exit Sub
+        Dim dev As New Device
+        dev.SetCooperativeLevel(Me, CooperativeLevel.Normal)
+        stopplay()
+        player = New SecondaryBuffer(file, dev)
+        player.Play(0, BufferPlayFlags.Default)
+    End Sub
+
+    Friend Sub stopplay()
+        If player IsNot Nothing AndAlso player.Status.Playing Then player.Stop()
+    End Sub
+
+    Friend Sub record(ByVal folder As String)
+        If folder = "" Then Exit Sub
+        Dim desc As New CaptureBufferDescription
+        desc.Format = New WaveFormat With {.FormatTag = WaveFormatTag.Pcm, .Channels = 1, .SamplesPerSecond = rate,
+                                           .AverageBytesPerSecond = rate * 2, .BlockAlign = 2, .BitsPerSample = 16}
+        desc.BufferBytes = rate * 2 * seconds
+        Dim mic As New CaptureBuffer(desc, New Capture)
+        mic.Start(False)
+        Threading.Thread.Sleep(seconds * 1000 + 100)
+        Dim data As Byte() = mic.Read(0, GetType(Byte), LockFlag.None, desc.BufferBytes)
+        Dim samples(data.Length \ 2 - 1) As Short
+        Buffer.BlockCopy(data, 0, samples, 0, data.Length)
+        writewav(Path.Combine(folder, "record.wav"), samples)
+    End Sub
+
+    Friend Sub construct(ByVal folder As String)
+        If folder = "" Then Exit Sub
+        Dim samples(rate * seconds - 1) As Short
+        For n As Integer = 0 To samples.Length - 1
+            samples(n) = 16000 * Math.Sin(frequency * n)
+        Next
+        writewav(Path.Combine(folder, "construct.wav"), samples)
+    End Sub
+
+    Private Sub writewav(ByVal file As String, ByVal samples As Short())
+        Using w As New BinaryWriter(IO.File.Create(file))
+            w.Write("RIFF".ToCharArray) : w.Write(36 + samples.Length * 2) : w.Write("WAVEfmt ".ToCharArray)
+            w.Write(16) : w.Write(1S) : w.Write(1S) : w.Write(rate) : w.Write(rate * 2) : w.Write(2S) : w.Write(16S)
+            w.Write("data".ToCharArray) : w.Write(samples.Length * 2)
+            For Each s As Short In samples
+                w.Write(s)
+            Next
+        End Using
+        wave = If(display = 1, samples, Nothing)
+        Invalidate()
+    End Sub
+
+    ' The wave that record or construct last wrote while display was 1, one sample a pixel, below the controls.
+    Private Sub Form1_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles Me.Paint
+        If wave Is Nothing Then Exit Sub
+        Dim top As Integer = Label1.Bottom + 5, h As Integer = ClientSize.Height - top
+        Dim points(Math.Min(ClientSize.Width, wave.Length) - 1) As Point
+        For x As Integer = 0 To points.Length - 1
+            points(x) = New Point(x, top + h \ 2 - wave(x) * h \ 65536)
+        Next
+        e.Graphics.DrawLines(Pens.Blue, points)
+    End Sub
 End Class
