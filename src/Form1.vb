@@ -63,6 +63,7 @@ Public Class Form1
         display = CheckBox1.CheckState
 
     End Sub
+
     ' Sound is 16-bit mono PCM at 8000 samples per second; frequency is radians per sample.
     Const rate As Integer = 8000, seconds As Integer = 2
     Friend frequency As Double = 2 * Math.PI * 1000 / rate
