@@ -18,16 +18,16 @@ Public Class Form1
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim MyFilePath As String = ""
+        Dim MyFolderPath As String = ""
         With New FolderBrowserDialog
             .SelectedPath = "c:\windows\media"
             .Description = "browse for folder to store recorded audio"
 
             If (.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
-                MyFilePath = .SelectedPath
+                MyFolderPath = .SelectedPath
             End If
         End With
-        record(MyFilePath)
+        record(MyFolderPath)
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
@@ -35,16 +35,16 @@ Public Class Form1
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim MyFilePath As String = ""
+        Dim MyFolderPath As String = ""
         With New FolderBrowserDialog
             .SelectedPath = "c:\windows\media"
             .Description = "browse for folder to store recorded audio"
 
             If (.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
-                MyFilePath = .SelectedPath
+                MyFolderPath = .SelectedPath
             End If
         End With
-        construct(MyFilePath)
+        construct(MyFolderPath)
     End Sub
 
     ''' <summary>
