@@ -2,7 +2,7 @@ Imports System.IO
 Imports soundinput
 Imports Xunit
 
-' One test a job of Form1, run on a shown form as the program shows it.
+' Tests of what Form1 does, each on a shown form as the program shows it.
 Public Class Form1Tests
     Private ReadOnly folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
     Private ReadOnly printed As New StringWriter
